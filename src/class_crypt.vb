@@ -278,7 +278,7 @@ Public Class class_crypt
             For lCountInalt = 1 To Len(sPassword)
                 'neuen Verschiebungsschlüssel erzeugen
                 'durch einzelne hintereinanderhängung mit "&"
-                sKeyCode = sKeyCode & Chr$(Asc(Mid$(sPassword, lCountInalt, 1)) - lZaehlerSchluessel)
+                sKeyCode = sKeyCode & Chr(Asc(Mid$(sPassword, lCountInalt, 1)) - lZaehlerSchluessel)
                 'Zähler der Veschiebung inkrementieren
                 lZaehlerSchluessel = lZaehlerSchluessel + 1
                 If lZaehlerSchluessel = 29 Then
@@ -294,9 +294,9 @@ Public Class class_crypt
                 'Keys recyceln um auf die jeweilige Länge zu kommen...
                 bKeyCode = CByte(Asc(Mid$(sKeyCode, lCountInalt, 1)))
                 If bOriginal = bKeyCode Then
-                    VernamCode = VernamCode & Chr$(bOriginal)
+                    VernamCode = VernamCode & Chr(bOriginal)
                 Else
-                    VernamCode = VernamCode & Chr$(bOriginal Xor bKeyCode)
+                    VernamCode = VernamCode & Chr(bOriginal Xor bKeyCode)
                 End If
             Next
 
