@@ -103,6 +103,10 @@ Public Class Employee
         End Get
     End Property
 
+    Public Overrides Function ToString() As String
+        Return Name
+    End Function
+
 
     Public Sub RequestStatus(ByVal taskID As Integer)
         Form1.stopT1()
