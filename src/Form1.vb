@@ -458,7 +458,7 @@ Public Class Form1
                     Next
                     checkCopy(iName.ToString)
                 ElseIf datumZ <= iName And remind_timeOK = True And cMind.saveErledigt(iName) = False Then
-                    If rOk <> remind_time_zeile And remind_time_zeile <> -1 Then
+                    If rOk <> remind_time_zeile And remind_time_zeile <> -1 And remind_time_zeile < DataGridView1.Rows.Count Then
 
                         For j = 0 To DataGridView1.Rows(remind_time_zeile).Cells.Count - 1
                             DataGridView1.Rows(remind_time_zeile).Cells(j).Style.BackColor = remind_time_color
