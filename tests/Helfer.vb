@@ -43,6 +43,7 @@ Module Helfer
         ui.SetApartmentState(Threading.ApartmentState.STA)
         ui.Start()
         ui.Join()
+        IO.Directory.Delete(Environment.CurrentDirectory, True)
         If fehler IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(fehler).Throw()
     End Sub
 
