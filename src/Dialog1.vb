@@ -13,6 +13,14 @@ Public Class Dialog1
         antwort(3)
     End Sub
 
+    ' Schließen ohne Antwort gilt als abbrechen, damit der Countdown weiterläuft.
+    Private Sub Dialog1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If e.CloseReason = CloseReason.UserClosing Then
+            e.Cancel = True
+            antwort(3)
+        End If
+    End Sub
+
     Private Sub antwort(ByVal erg As Integer)
         Form1.dialogErg = erg
         Me.Visible = False

@@ -16,6 +16,13 @@ Public Class Dialog1Tests
                    Assert.Equal(4, f.DataGridView1.Rows.Count)
                    Assert.NotEqual(Color.Red, f.DataGridView1.Rows(0).Cells(0).Style.BackColor)
 
+                   ' Schließen ohne Antwort bricht ab.
+                   ZellKlick(f, 7, 0)
+                   d.Close()
+                   Assert.False(d.Visible)
+                   Assert.True(f.timer_remind.Enabled)
+                   Assert.Equal(4, f.DataGridView1.Rows.Count)
+
                    ZellKlick(f, 7, 0)
                    d.Button1.PerformClick()
                    Assert.True(f.timer_remind.Enabled)
