@@ -22,8 +22,8 @@ Module Helfer
         Return New Net.WebProxy("http://127.0.0.1:" & port)
     End Function
 
-    Sub Starte(ini As String, test As Action(Of Form1), Optional proxy As Net.WebProxy = Nothing)
-        Net.WebRequest.DefaultWebProxy = If(proxy, OhneServer())
+    Sub Starte(ini As String, test As Action(Of Form1))
+        Net.WebRequest.DefaultWebProxy = OhneServer()
         NeuerOrdner()
         If ini IsNot Nothing Then IO.File.WriteAllText("savedaten.ini", ini)
         Meldungen.Clear()
