@@ -6,7 +6,8 @@ Public Class class_checkWiederholung
 
         Dim wert1 As New class_objekt("", Color.White, 0)
         Using wert2 As New class_checkWiederholung()
-            merke = CBool(MsgBox(wert2.ckeckW(Form1.saveEdit).ToString))
+            merke = wert2.ckeckW(Form1.saveEdit)
+            MsgBox(merke.ToString)
         End Using
         If merke And Form1.cMind.saveWiederholung(Form1.aktWerte(Form1.saveEdit)) <> Form1.leerZeichen Then
             If Form1.cMind.saveWiederholung(Form1.aktWerte(Form1.saveEdit)) = "täglich" Then

@@ -59,10 +59,9 @@ Public Class class_crypt
             Dim ret As String = [String].Empty
             Dim iRand As Integer = Integer.Parse(str.Substring(str.LastIndexOf("\") + 1))
             str = str.Substring(0, str.LastIndexOf("\"))
-            Dim splits As String() = str.Split(New Char() {"\"c})
-
-            For Each spl As String In splits
-                Dim iChar As Integer = Microsoft.VisualBasic.Asc(CChar(spl))
+            ' Jedes verschlüsselte Zeichen steht vor einem "\", auch wenn es selbst ein "\" ist.
+            For i As Integer = 0 To str.Length - 1 Step 2
+                Dim iChar As Integer = Microsoft.VisualBasic.Asc(str(i))
                 Dim c As Char = Microsoft.VisualBasic.Chr(iChar Xor iRand)
                 ret += c.ToString()
             Next
@@ -167,7 +166,8 @@ Public Class class_crypt
 
                 'Die verschlüsselte Daten werden dann als Klartext-Daten aus dem Speicherstrom mobjMemoryStreams entnommen... 
 
-                Dim cryptstring As String = System.Text.Encoding.Default.GetString(mobjMemoryStream.ToArray())
+                ' Codepage 1252 macht aus jedem Byte genau ein Zeichen und wieder dasselbe Byte.
+                Dim cryptstring As String = System.Text.Encoding.GetEncoding(1252).GetString(mobjMemoryStream.ToArray())
 
                 If check2 = True Then
                     mobjStreamWriter = New StreamWriter("webcam_ge.ini")
@@ -188,7 +188,9 @@ Public Class class_crypt
                 'Falls der String entschlüsselt werden muss...
                 If check2 = True Then
                     Dim objdataReader As New StreamReader("webcam_ge.ini")
-                    Wort = objdataReader.ReadLine
+                    ' Der Geheimtext kann selbst Zeilenumbrüche enthalten: alles bis auf das Zeilenende von WriteLine lesen.
+                    Wort = objdataReader.ReadToEnd
+                    Wort = Wort.Remove(Wort.Length - Environment.NewLine.Length)
                     objdataReader.Close()
                 End If
 
@@ -201,7 +203,7 @@ Public Class class_crypt
 
                 Dim mobjICryptoTransform2 As  _
                 ICryptoTransform = mobjDESProvider.CreateDecryptor()
-                mobjMemoryStream = New MemoryStream(System.Text.Encoding.Default.GetBytes(Wort))
+                mobjMemoryStream = New MemoryStream(System.Text.Encoding.GetEncoding(1252).GetBytes(Wort))
 
                 mobjCryptoStream = New CryptoStream(mobjMemoryStream, mobjICryptoTransform2, CryptoStreamMode.Read)
 

@@ -106,6 +106,27 @@ Public Class TerminTests
     End Sub
 
     <Fact>
+    Public Sub Wiederholung_beim_Aendern_nur_wenn_sie_sich_aendert()
+        Dim a As Date = Now.Date.AddDays(1).AddHours(8)
+        Starte(Eintrag(a, "A", wiederholung:="täglich") & Eintrag(a.AddDays(1), "A", wiederholung:="täglich"), Sub(f)
+                   Antworte("OK")
+                   ZellKlick(f, 6, 0)
+                   Antworte("OK")
+                   Using w As New class_checkWiederholung
+                       w.dodo()
+                   End Using
+                   Assert.Equal(0, f.merkeAlle.Count)
+
+                   f.RadioButton1.Checked = True
+                   Antworte("OK")
+                   Using w As New class_checkWiederholung
+                       w.dodo()
+                   End Using
+                   Assert.Equal(a.AddDays(1).ToString("yyyyMMddHHmm") & "00000", f.merkeAlle.GetKey(0))
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Loeschen_nach_Rueckfrage()
         Starte(Eintrag(Now.AddDays(1), "eins") & Eintrag(Now.AddDays(2), "zwei"), Sub(f)
                    Antworte("No")
