@@ -59,7 +59,7 @@ Public Class Form1
     Public Function convBMPtoICO(ByVal theBMP As Image, ByVal newSize As Size) As Icon
 
         Dim tmpBITMAP As New Bitmap(newSize.Width, newSize.Height)
-        tmpBITMAP = theBMP
+        Graphics.FromImage(tmpBITMAP).DrawImage(theBMP, 0, 0, newSize.Width, newSize.Height)
 
         Return (Icon.FromHandle(tmpBITMAP.GetHicon))
 
@@ -264,8 +264,9 @@ Public Class Form1
             dialogErg = 0
         Else
             If dialogErg = 1 Then
-
-
+                If remind_time_zeile = merkeRows Then
+                    remind_time_zeile = -1
+                End If
                 cMind.loescheWerte(aktWerte.Item(merkeRows))
             ElseIf dialogErg = 2 Then
                 For Each ii In merkeAlle.Keys

@@ -28,7 +28,7 @@ Public Class class_message_dialog
 
         Dim selection As System.Windows.Forms.DialogResult
 
-        selection = MessageBox.Show(text, "", MessageBoxButtons.OK, MessageBoxIcon.Question)
+        selection = MessageBox.Show(text, "", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
         Return selection
 
