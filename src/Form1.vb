@@ -312,8 +312,8 @@ Public Class Form1
                     Using copyI As New class_copy_zeile
                         dataI = copyI.getTaeglich(aktWerte(e.RowIndex))
 
-                        If dataI.a <> "" Then
-                            merkeAlle.Add(dataI.a, dataI.b)
+                        If dataI.key <> "" Then
+                            merkeAlle.Add(dataI.key, dataI.farbe)
                         End If
 
                     End Using
@@ -321,16 +321,16 @@ Public Class Form1
                     Using copyI As New class_copy_zeile
                         dataI = copyI.getMonatlich(aktWerte(e.RowIndex))
 
-                        If dataI.a <> "" Then
-                            merkeAlle.Add(dataI.a, dataI.b)
+                        If dataI.key <> "" Then
+                            merkeAlle.Add(dataI.key, dataI.farbe)
                         End If
                     End Using
                 ElseIf cMind.saveWiederholung(aktWerte(e.RowIndex)) = "jährlich" Then
                     Using copyI As New class_copy_zeile
                         dataI = copyI.getJaerlich(aktWerte(e.RowIndex))
 
-                        If dataI.a <> "" Then
-                            merkeAlle.Add(dataI.a, dataI.b)
+                        If dataI.key <> "" Then
+                            merkeAlle.Add(dataI.key, dataI.farbe)
                         End If
                     End Using
                 End If
@@ -338,8 +338,8 @@ Public Class Form1
                 If merkeAlle.Count > 0 Then
                     merkeAlle.Add(aktWerte(e.RowIndex), cMind.getFarbe(aktWerte(e.RowIndex)))
 
-                    For j As Integer = 0 To DataGridView1.Rows(dataI.c).Cells.Count - 1
-                        DataGridView1.Rows(dataI.c).Cells(j).Style.BackColor = farbeZO("loeschen")
+                    For j As Integer = 0 To DataGridView1.Rows(dataI.zeile).Cells.Count - 1
+                        DataGridView1.Rows(dataI.zeile).Cells(j).Style.BackColor = farbeZO("loeschen")
                     Next
 
                     Dialog1.Visible = True

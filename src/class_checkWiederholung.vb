@@ -14,16 +14,16 @@ Public Class class_checkWiederholung
 
                 Using wert As New class_copy_zeile()
                     wert1 = CType(wert.getTaeglich(CStr(Form1.aktWerte(Form1.saveEdit))), class_objekt)
-                    If wert1.a <> "" Then
-                        Form1.merkeAlle.Add(wert1.a, wert1.b)
+                    If wert1.key <> "" Then
+                        Form1.merkeAlle.Add(wert1.key, wert1.farbe)
                     End If
                 End Using
             Else
                 If Form1.cMind.saveWiederholung(Form1.aktWerte(Form1.saveEdit)) = "monatlich" Then
                     Using wert As New class_copy_zeile()
                         wert1 = CType(wert.getMonatlich(CStr(Form1.aktWerte(Form1.saveEdit))), class_objekt)
-                        If wert1.a <> "" Then
-                            Form1.merkeAlle.Add(wert1.a, wert1.b)
+                        If wert1.key <> "" Then
+                            Form1.merkeAlle.Add(wert1.key, wert1.farbe)
                         End If
                     End Using
 
@@ -31,8 +31,8 @@ Public Class class_checkWiederholung
                     If Form1.cMind.saveWiederholung(Form1.aktWerte(Form1.saveEdit)) = "jährlich" Then
                         Using wert As New class_copy_zeile()
                             wert1 = CType(wert.getJaerlich(CStr(Form1.aktWerte(Form1.saveEdit))), class_objekt)
-                            If wert1.a <> "" Then
-                                Form1.merkeAlle.Add(wert1.a, wert1.b)
+                            If wert1.key <> "" Then
+                                Form1.merkeAlle.Add(wert1.key, wert1.farbe)
                             End If
                         End Using
 

@@ -161,18 +161,18 @@ Public Class class_copy_zeile
 
         Dim dateI As Date = form1.cMind.saveTermin(tmpI)
         Dim dateNew As Date = dateI.AddDays(1)
-        Dim numberCountr As Integer = 0
+        Dim zeile As Integer = 0
 
         For Each key As String In form1.cMind.saveMind.Keys
 
 
             If form1.cMind.saveTermin(key) = dateNew.ToString.Substring(0, dateNew.ToString.Length - 3) And form1.cMind.saveBemerkung(key) = form1.cMind.saveBemerkung(tmpI) Then
-                Return New class_objekt(key, form1.cMind.getFarbe(key), numberCountr)
+                Return New class_objekt(key, form1.cMind.getFarbe(key), zeile)
             End If
 
 
 
-            numberCountr += 1
+            zeile += 1
 
 
         Next
@@ -188,18 +188,18 @@ Public Class class_copy_zeile
 
         Dim dateI As Date = form1.cMind.saveTermin(tmpI)
         Dim dateNew As Date = dateI.AddMonths(1)
-        Dim numberCountr As Integer = 0
+        Dim zeile As Integer = 0
 
         For Each key As String In form1.cMind.saveMind.Keys
 
 
             If form1.cMind.saveTermin(key) = dateNew.ToString.Substring(0, dateNew.ToString.Length - 3) And form1.cMind.saveBemerkung(key) = form1.cMind.saveBemerkung(tmpI) Then
 
-                Return New class_objekt(key, form1.cMind.getFarbe(key), numberCountr)
+                Return New class_objekt(key, form1.cMind.getFarbe(key), zeile)
 
             End If
 
-            numberCountr += 1
+            zeile += 1
         Next
 
         Return New class_objekt("", Color.White, 0)
@@ -213,18 +213,18 @@ Public Class class_copy_zeile
 
         Dim dateI As Date = form1.cMind.saveTermin(tmpI)
         Dim dateNew As Date = dateI.AddYears(1)
-        Dim numberCountr As Integer = 0
+        Dim zeile As Integer = 0
 
         For Each key As String In form1.cMind.saveMind.Keys
 
 
             If form1.cMind.saveTermin(key) = dateNew.ToString.Substring(0, dateNew.ToString.Length - 3) And form1.cMind.saveBemerkung(key) = form1.cMind.saveBemerkung(tmpI) Then
 
-                Return New class_objekt(key, form1.cMind.getFarbe(key), numberCountr)
+                Return New class_objekt(key, form1.cMind.getFarbe(key), zeile)
 
             End If
 
-            numberCountr += 1
+            zeile += 1
         Next
 
         Return New class_objekt("", Color.White, 0)

@@ -3,21 +3,21 @@ Public Class class_objekt
     '#####################################################################################################################################
     '#####################################################################################################################################
 
-    Public Sub New(ByVal aI As Object, ByVal bI As Object, ByVal cI As Object)
+    Public Sub New(ByVal keyI As Object, ByVal farbeI As Object, ByVal zeileI As Object)
 
 
-        Me.a = aI
-        Me.b = bI
-        Me.c = cI
+        Me.key = keyI
+        Me.farbe = farbeI
+        Me.zeile = zeileI
 
     End Sub
 
     '#####################################################################################################################################
     '#####################################################################################################################################
 
-    Public a As String
-    Public b As Color
-    Public c As Integer
+    Public key As String
+    Public farbe As Color
+    Public zeile As Integer
 
 
 End Class
