@@ -1,19 +1,19 @@
 Public Class class_checkWiederholung
     Implements IDisposable
 
-    Sub dodo()
+    Sub merkeFolgetermin()
         Dim merke As Boolean = False
 
         Dim wert1 As New class_objekt("", Color.White, 0)
         Using wert2 As New class_checkWiederholung()
-            merke = wert2.ckeckW(Form1.saveEdit)
+            merke = wert2.checkW(Form1.saveEdit)
             MsgBox(merke.ToString)
         End Using
         If merke And Form1.cMind.saveWiederholung(Form1.aktWerte(Form1.saveEdit)) <> Form1.leerZeichen Then
             If Form1.cMind.saveWiederholung(Form1.aktWerte(Form1.saveEdit)) = "täglich" Then
 
                 Using wert As New class_copy_zeile()
-                    wert1 = CType(wert.getTaeglich(CStr(Form1.aktWerte(Form1.saveEdit))), class_objekt)
+                    wert1 = wert.getTaeglich(Form1.aktWerte(Form1.saveEdit))
                     If wert1.key <> "" Then
                         Form1.merkeAlle.Add(wert1.key, wert1.farbe)
                     End If
@@ -21,7 +21,7 @@ Public Class class_checkWiederholung
             Else
                 If Form1.cMind.saveWiederholung(Form1.aktWerte(Form1.saveEdit)) = "monatlich" Then
                     Using wert As New class_copy_zeile()
-                        wert1 = CType(wert.getMonatlich(CStr(Form1.aktWerte(Form1.saveEdit))), class_objekt)
+                        wert1 = wert.getMonatlich(Form1.aktWerte(Form1.saveEdit))
                         If wert1.key <> "" Then
                             Form1.merkeAlle.Add(wert1.key, wert1.farbe)
                         End If
@@ -30,7 +30,7 @@ Public Class class_checkWiederholung
                 Else
                     If Form1.cMind.saveWiederholung(Form1.aktWerte(Form1.saveEdit)) = "jährlich" Then
                         Using wert As New class_copy_zeile()
-                            wert1 = CType(wert.getJaerlich(CStr(Form1.aktWerte(Form1.saveEdit))), class_objekt)
+                            wert1 = wert.getJaerlich(Form1.aktWerte(Form1.saveEdit))
                             If wert1.key <> "" Then
                                 Form1.merkeAlle.Add(wert1.key, wert1.farbe)
                             End If
@@ -45,9 +45,8 @@ Public Class class_checkWiederholung
     End Sub
 #Region "IDisposable Support"
 
-    Public Function ckeckW(ByVal rowsOld As Object) As Boolean
+    Public Function checkW(ByVal rowsOld As Object) As Boolean
 
-        Dim value As Boolean = True
         If Form1.cMind.saveWiederholung(Form1.aktWerte(rowsOld)) = Form1.leerZeichen And Form1.RadioButton1.Checked = True Then
             Return False
         End If

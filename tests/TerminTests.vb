@@ -113,14 +113,14 @@ Public Class TerminTests
                    ZellKlick(f, 6, 0)
                    Antworte("OK")
                    Using w As New class_checkWiederholung
-                       w.dodo()
+                       w.merkeFolgetermin()
                    End Using
                    Assert.Equal(0, f.merkeAlle.Count)
 
                    f.RadioButton1.Checked = True
                    Antworte("OK")
                    Using w As New class_checkWiederholung
-                       w.dodo()
+                       w.merkeFolgetermin()
                    End Using
                    Assert.Equal(a.AddDays(1).ToString("yyyyMMddHHmm") & "00000", f.merkeAlle.GetKey(0))
                End Sub)
