@@ -1,5 +1,5 @@
 Public Class Form1
-    Dim employees As New List(Of Employee)
+    Dim wiederholungen As New List(Of Employee)
     Dim tasks As New List(Of Task)
     Dim remind_time As DateTime = Now
     Dim remind_time_zeile As Integer = -1
@@ -66,10 +66,10 @@ Public Class Form1
     End Function
 
     Private Sub PopulateLists()
-        employees.Add(New Employee("täglich"))
-        employees.Add(New Employee("monatlich"))
-        employees.Add(New Employee("jährlich"))
-        employees.Add(New Employee(leerZeichen))
+        wiederholungen.Add(New Employee("täglich"))
+        wiederholungen.Add(New Employee("monatlich"))
+        wiederholungen.Add(New Employee("jährlich"))
+        wiederholungen.Add(New Employee(leerZeichen))
     End Sub
 
     Private Sub AddColumns()
@@ -120,8 +120,8 @@ Public Class Form1
         End With
         oWidth = oWidth + 40
         Dim WiederholungCol As New DataGridViewComboBoxColumn
-        For Each employee In employees
-            WiederholungCol.Items.Add(employee)
+        For Each wiederholung In wiederholungen
+            WiederholungCol.Items.Add(wiederholung)
         Next
         With WiederholungCol
             .Name = "Wiederholung"
@@ -177,23 +177,21 @@ Public Class Form1
         aktWerte.Clear()
         For Each key As String In cMind.saveMind.Keys
             Dim tmpI As Integer = 3
-            For ii As Integer = 0 To employees.Count - 1
-                If employees.Item(ii).Name = cMind.saveWiederholung(key) Then
+            For ii As Integer = 0 To wiederholungen.Count - 1
+                If wiederholungen.Item(ii).Name = cMind.saveWiederholung(key) Then
                     tmpI = ii
                 End If
             Next
-            tasks.Add(New Task(i, cMind.saveTermin(key), cMind.saveBemerkung(key), cMind.saveErledigt(key), cMind.saveAlarm(key), employees(tmpI)))
+            tasks.Add(New Task(i, cMind.saveTermin(key), cMind.saveBemerkung(key), cMind.saveErledigt(key), cMind.saveAlarm(key), wiederholungen(tmpI)))
             aktWerte.Add(i - 1, key)
             i = i + 1
         Next
         DataGridView1.DataSource = tasks
 
-        Dim rOk As Integer = 0
-        Dim iName As String
+        Dim zeile As Integer = 0
         Dim datumZ As String
         Dim j As Integer
         For Each key As String In cMind.saveMind.Keys
-            iName = key
             Dim tt(4) As String
 
             tt(0) = Now.Year
@@ -204,26 +202,26 @@ Public Class Form1
 
             datumZ = String.Concat(tt)
 
-            cMind.setFarbe(iName, Color.White)
+            cMind.setFarbe(key, Color.White)
 
-            If datumZ > iName Then
-                cMind.setFarbe(iName, farbeZO("altereintrag"))
+            If datumZ > key Then
+                cMind.setFarbe(key, farbeZO("altereintrag"))
 
-                For j = 0 To DataGridView1.Rows(rOk).Cells.Count - 1
-                    DataGridView1.Rows(rOk).Cells(j).Style.BackColor = farbeZO("altereintrag")
+                For j = 0 To DataGridView1.Rows(zeile).Cells.Count - 1
+                    DataGridView1.Rows(zeile).Cells(j).Style.BackColor = farbeZO("altereintrag")
                 Next
             End If
 
 
-            If cMind.saveErledigt(iName) Then
-                cMind.setFarbe(iName, farbeZO("erledigt"))
-                For j = 0 To DataGridView1.Rows(rOk).Cells.Count - 1
-                    DataGridView1.Rows(rOk).Cells(j).Style.BackColor = farbeZO("erledigt")
+            If cMind.saveErledigt(key) Then
+                cMind.setFarbe(key, farbeZO("erledigt"))
+                For j = 0 To DataGridView1.Rows(zeile).Cells.Count - 1
+                    DataGridView1.Rows(zeile).Cells(j).Style.BackColor = farbeZO("erledigt")
                 Next
             End If
 
 
-            rOk = rOk + 1
+            zeile = zeile + 1
         Next
     End Sub
 
@@ -355,7 +353,7 @@ Public Class Form1
             End Using
 
 
-            If dialogErg = 7 Then
+            If dialogErg = DialogResult.No Then
 
                 For j As Integer = 0 To DataGridView1.Rows(e.RowIndex).Cells.Count - 1
                     DataGridView1.Rows(e.RowIndex).Cells(j).Style.BackColor = cMind.getFarbe(aktWerte(e.RowIndex))
@@ -407,10 +405,10 @@ Public Class Form1
             Dim taskID As Integer = DataGridView1.Item(0, e.RowIndex).Value
 
 
-            Dim emp As Employee = TryCast(DataGridView1.Rows(e.RowIndex).Cells("Wiederholung").Value, Employee)
+            Dim wiederholung As Employee = TryCast(DataGridView1.Rows(e.RowIndex).Cells("Wiederholung").Value, Employee)
 
-            If Not (emp Is Nothing) Then
-                emp.RequestStatus(taskID)
+            If Not (wiederholung Is Nothing) Then
+                wiederholung.RequestStatus(taskID)
             Else
                 MessageBox.Show(String.Format("Task {0} is unassigned.", taskID), _
                                 "Status Request")
@@ -426,14 +424,12 @@ Public Class Form1
 
         ' farbe löschen
         Try
-            Dim rOk As Integer = 0
-            Dim iName As String
+            Dim zeile As Integer = 0
             Dim datumZ As String
             Dim j As Integer
             Dim remind_timeOK As Boolean = True
 
             For Each key As String In cMind.saveMind.Keys
-                iName = key
 
                 Dim tt(4) As String
 
@@ -446,41 +442,41 @@ Public Class Form1
                 datumZ = String.Concat(tt)
 
 
-                If DataGridView1.Rows(rOk).Cells(0).Style.BackColor = farbeZO("editieren") Then
+                If DataGridView1.Rows(zeile).Cells(0).Style.BackColor = farbeZO("editieren") Then
 
-                ElseIf cMind.saveErledigt(iName) Then
-                    For j = 0 To DataGridView1.Rows(rOk).Cells.Count - 1
-                        DataGridView1.Rows(rOk).Cells(j).Style.BackColor = farbeZO("erledigt")
+                ElseIf cMind.saveErledigt(key) Then
+                    For j = 0 To DataGridView1.Rows(zeile).Cells.Count - 1
+                        DataGridView1.Rows(zeile).Cells(j).Style.BackColor = farbeZO("erledigt")
                     Next
-                ElseIf datumZ > iName Then
+                ElseIf datumZ > key Then
 
-                    For j = 0 To DataGridView1.Rows(rOk).Cells.Count - 1
-                        DataGridView1.Rows(rOk).Cells(j).Style.BackColor = farbeZO("altereintrag")
+                    For j = 0 To DataGridView1.Rows(zeile).Cells.Count - 1
+                        DataGridView1.Rows(zeile).Cells(j).Style.BackColor = farbeZO("altereintrag")
                     Next
-                    checkCopy(iName.ToString)
-                ElseIf datumZ <= iName And remind_timeOK = True And cMind.saveErledigt(iName) = False Then
-                    If rOk <> remind_time_zeile And remind_time_zeile <> -1 And remind_time_zeile < DataGridView1.Rows.Count Then
+                    checkCopy(key)
+                ElseIf datumZ <= key And remind_timeOK = True And cMind.saveErledigt(key) = False Then
+                    If zeile <> remind_time_zeile And remind_time_zeile <> -1 And remind_time_zeile < DataGridView1.Rows.Count Then
 
                         For j = 0 To DataGridView1.Rows(remind_time_zeile).Cells.Count - 1
                             DataGridView1.Rows(remind_time_zeile).Cells(j).Style.BackColor = remind_time_color
                         Next
                     End If
-                    remind_time_color = DataGridView1.Rows(rOk).Cells(0).Style.BackColor
+                    remind_time_color = DataGridView1.Rows(zeile).Cells(0).Style.BackColor
 
                     remind_timeOK = False
 
-                    For j = 0 To DataGridView1.Rows(rOk).Cells.Count - 1
-                        DataGridView1.Rows(rOk).Cells(j).Style.BackColor = farbeZO("naechsterTermin")
+                    For j = 0 To DataGridView1.Rows(zeile).Cells.Count - 1
+                        DataGridView1.Rows(zeile).Cells(j).Style.BackColor = farbeZO("naechsterTermin")
                     Next
-                    remind_time = cMind.saveTermin(iName)
-                    remind_time_zeile = rOk
-                ElseIf cMind.saveErledigt(iName) = False Then
-                    For j = 0 To DataGridView1.Rows(rOk).Cells.Count - 1
-                        DataGridView1.Rows(rOk).Cells(j).Style.BackColor = farbeZO("normal")
+                    remind_time = cMind.saveTermin(key)
+                    remind_time_zeile = zeile
+                ElseIf cMind.saveErledigt(key) = False Then
+                    For j = 0 To DataGridView1.Rows(zeile).Cells.Count - 1
+                        DataGridView1.Rows(zeile).Cells(j).Style.BackColor = farbeZO("normal")
                     Next
                 End If
 
-                rOk = rOk + 1
+                zeile = zeile + 1
             Next
 
 
@@ -568,10 +564,7 @@ Public Class Form1
     Private Sub NotifyIcon1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles NotifyIcon1.MouseDown
         Me.Visible = False
         If e.Button = Windows.Forms.MouseButtons.Right Then
-            Dim Position As System.Drawing.Point
-            Position.X = Cursor.Position.X
-            Position.Y = Cursor.Position.Y
-            Me.ContextMenuStrip1.Show(Position)
+            Me.ContextMenuStrip1.Show(Cursor.Position)
         End If
         If e.Button = Windows.Forms.MouseButtons.Left Then
             Me.ContextMenuStrip1.Hide()
@@ -645,7 +638,7 @@ Public Class Form1
                 neuIO = ""
                 ' Editieren
                 If saveEdit > -1 Then
-                    If DirectCast(datumVoll, String).Substring(0, datumVoll.Length - 5) <> DirectCast(aktWerte(saveEdit).Substring(0, aktWerte(saveEdit).Length - 5), String) Then
+                    If datumVoll.Substring(0, datumVoll.Length - 5) <> aktWerte(saveEdit).Substring(0, aktWerte(saveEdit).Length - 5) Then
                         cMind.loescheWerte(aktWerte(saveEdit))
                         neuIO = datumVoll
                     Else
@@ -677,9 +670,9 @@ Public Class Form1
                 End If
 
                 If ComboBox2.Visible Then
-                    cMind.setWerte(neuIO.ToString, datum, TextBox3.Text, False, CheckBox1.Checked, ComboBox2.Text)
+                    cMind.setWerte(neuIO, datum, TextBox3.Text, False, CheckBox1.Checked, ComboBox2.Text)
                 Else
-                    cMind.setWerte(neuIO.ToString, datum, TextBox3.Text, False, CheckBox1.Checked, leerZeichen)
+                    cMind.setWerte(neuIO, datum, TextBox3.Text, False, CheckBox1.Checked, leerZeichen)
                 End If
 
                 cMind.saveWerte()
@@ -697,12 +690,7 @@ Public Class Form1
     End Sub
 
     Private Function pruefeZeit(ByVal zeitI As Object) As Boolean
-        Dim ss As String = Now.Day & "."
-        Dim s As String = ss & Now.Month & "."
-        Dim ss2 As String = s & Now.Year & " "
-        Dim ss3 As String = ss2 & zeitI
-
-        If IsDate(ss3) Then
+        If IsDate(Now.Day & "." & Now.Month & "." & Now.Year & " " & zeitI) Then
             Return True
         Else
             Return False
@@ -744,7 +732,7 @@ Public Class Form1
         End Using
 
 
-        If dialogErg = 7 Then
+        If dialogErg = DialogResult.No Then
             For Each i As Integer In tmpSort.Keys
                 For j As Integer = 0 To DataGridView1.Rows(i).Cells.Count - 1
                     DataGridView1.Rows(i).Cells(j).Style.BackColor = tmpSort(i)
@@ -779,26 +767,22 @@ Public Class Form1
         Dim tmpColor As New SortedList
         tmpDelInt = 0
 
-        Dim v(4) As String
+        Dim tt(4) As String
 
 
-        v(0) = Now.Year
-        v(1) = fuelleNull2(Now.Month).ToString
-        v(2) = fuelleNull2(Now.Day).ToString
-        v(3) = fuelleNull2(Now.Hour).ToString
-        v(4) = fuelleNull2(Now.Minute).ToString
+        tt(0) = Now.Year
+        tt(1) = fuelleNull2(Now.Month).ToString
+        tt(2) = fuelleNull2(Now.Day).ToString
+        tt(3) = fuelleNull2(Now.Hour).ToString
+        tt(4) = fuelleNull2(Now.Minute).ToString
 
-        Dim dV2 As String
-        dV2 = String.Concat(v)
+        Dim datumZ As String
+        datumZ = String.Concat(tt)
 
 
         For Each key As String In cMind.saveMind.Keys
 
-            Dim key2 As String = key
-            Dim key3 As String
-            key3 = key2.Substring(0, key2.Length - 3)
-
-            If dV2 > key3 Then
+            If datumZ > key.Substring(0, key.Length - 3) Then
                 tmpSort.Add(tmpDelInt, Now)
 
                 tmpColor.Add(tmpDelInt, DataGridView1.Rows(tmpDelInt).Cells(0).Style.BackColor)
@@ -823,7 +807,7 @@ Public Class Form1
         End Using
 
 
-        If dialogErg = 7 Then
+        If dialogErg = DialogResult.No Then
             For Each i As Integer In tmpSort.Keys
                 For j As Integer = 0 To DataGridView1.Rows(i).Cells.Count - 1
                     DataGridView1.Rows(i).Cells(j).Style.BackColor = tmpColor(i)
@@ -868,7 +852,7 @@ Public Class Form1
                         vbTab & "Wollen Sie das Programm jetzt verstecken?")
         End Using
         CheckBox2.Checked = False
-        If iExit = 7 Then
+        If iExit = DialogResult.No Then
             Return
         End If
         NotifyIcon1.Visible = True
