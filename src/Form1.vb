@@ -408,7 +408,7 @@ Public Class Form1
             Dim wiederholung As Employee = TryCast(DataGridView1.Rows(e.RowIndex).Cells("Wiederholung").Value, Employee)
 
             If Not (wiederholung Is Nothing) Then
-                wiederholung.RequestStatus(taskID)
+                wiederholung.editieren(taskID)
             Else
                 MessageBox.Show(String.Format("Task {0} is unassigned.", taskID), _
                                 "Status Request")

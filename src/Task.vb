@@ -78,7 +78,7 @@ Public Class Task
 End Class
 
 ''' <summary>
-''' Represents the Employee.
+''' Represents the repetition of a task (täglich, monatlich, jährlich or leerZeichen for none).
 ''' </summary>
 Public Class Employee
     Public Sub New(ByVal name As String)
@@ -108,7 +108,7 @@ Public Class Employee
     End Function
 
 
-    Public Sub RequestStatus(ByVal taskID As Integer)
+    Public Sub editieren(ByVal taskID As Integer)
         Form1.stopT1()
 
         ' Reset a highlight index whose key is no longer in aktWerte, so that no stale row is
